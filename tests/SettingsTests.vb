@@ -3,7 +3,7 @@ Public Class SettingsTests
     <Fact>
     Public Sub SettingsAreSavedOnceWhenTheMainWindowCloses()
         Dim saves = 0
-        Dim settings = Global.My.MySettings.Default
+        Dim settings = Global.My.MySettings.Default ' a second use must not add a second save handler
         AddHandler Global.My.Settings.SettingsSaving, Sub(sender, e) saves += 1
         Dim closer As New Timer With {.Interval = 500}
         AddHandler closer.Tick, Sub(sender, e)
